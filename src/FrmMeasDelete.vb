@@ -18,7 +18,8 @@ Public Class FrmMeasDelete
     Private ListOfAllMeasurements As Boolean
     Private MyMeasurementsForDeleting As List(Of String)
     ''' <summary>
-    ''' Running number for renumbered type-20 lines. Only a non-numeric line resets it to 0.
+    ''' Running number for renumbered type-20 lines. It is set to 0 before each write and by each
+    ''' non-numeric line.
     ''' </summary>
     Private MyCounter As Integer
 
@@ -60,6 +61,7 @@ Public Class FrmMeasDelete
                     Call GetItems()
                 End If
             End With
+            frmDialog.Dispose()
 
             If lbxMessungen.Items.Count > 0 Then
                 butMessungLoeschen.Enabled = True
@@ -74,7 +76,7 @@ Public Class FrmMeasDelete
     ''' <summary>
     ''' Reads every line into My3DCSOutputs. A type-20 line is listed only after codes 30, 10, 11,
     ''' 12 and 13 have each appeared, in any order, and before the first later line containing "|".
-    ''' A listed line needs five tab fields; fewer throws, which stops the read.
+    ''' A listed line needs five tab fields; fewer throws, which stops the read and empties the list.
     ''' </summary>
     Private Sub GetItems()
         Try
@@ -122,7 +124,7 @@ Public Class FrmMeasDelete
                         End If
 
                         If ListOfAllMeasurements = False Then
-                            If Split(.Item(My3DCSOutputs.Count - 1), vbTab)(0) = 20 Then
+                            If IsNumeric(AreaTyp) AndAlso AreaTyp = 20 Then
                                 Dim MeasName As String = Split(.Item(.Count - 1).ToString, vbTab)(1) & vbTab & Split(.Item(.Count - 1).ToString, vbTab)(2) &
                                                          vbTab & Split(.Item(.Count - 1).ToString, vbTab)(3) & vbTab & Split(.Item(.Count - 1).ToString, vbTab)(4)
 
@@ -137,6 +139,7 @@ Public Class FrmMeasDelete
 
         Catch ex As Exception
             FileClose(1)
+            lbxMessungen.Items.Clear()
             WriteErrorMessage(ex)
         End Try
     End Sub
@@ -200,6 +203,7 @@ Public Class FrmMeasDelete
 
                     ' Output mode truncates the file before the first line is written.
                     FileOpen(1, My3DCSFile, OpenMode.Output)
+                    MyCounter = 0
 
                     For NewOutPutLoop As Integer = MyNew3DCSOutputs.Count - 1 To 0 Step -1
                         PrintLine(1, MeasurmentsLineWithCorrectCounter(MyNew3DCSOutputs(NewOutPutLoop)))

@@ -66,7 +66,9 @@ Module mdlVariablenUndFunktionen
         message = (ex.Message & stack).Replace(vbCrLf, "; ")
 
         ' ShowMessage to user
-        MessageBox.Show(New Form() With {.TopMost = True}, message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Using Owner As New Form() With {.TopMost = True}
+            MessageBox.Show(Owner, message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Using
 
         ' Write line to log
         info = New FileInfo(Path.Combine(FolderAllUserSettings, "Debug.txt"))

@@ -61,9 +61,13 @@ Public Class JobTests
 
     <Fact>
     Public Sub ListShowsOnlyTheTypeTwentyLinesBetweenTheCodesAndTheFirstBar()
-        Dim Form = ListFile(DevLines)
+        ' The second file has a blank line between M1 and M2, which is passed over.
+        For Each Lines In {DevLines, DevLines.Take(8).Concat({""}).Concat(DevLines.Skip(8)).ToArray()}
+            Dim Form = ListFile(Lines)
 
-        Assert.Equal({Row("6", "M1", "a", "b"), Row("7", "M2", "a", "b"), Row("8", "M3", "a", "b")}, Form.lbxMessungen.Items.Cast(Of String)())
+            Assert.Equal({Row("6", "M1", "a", "b"), Row("7", "M2", "a", "b"), Row("8", "M3", "a", "b")}, Form.lbxMessungen.Items.Cast(Of String)())
+        Next
+        Assert.Equal(0, ClosedBoxes)
     End Sub
 
     <Fact>
@@ -100,9 +104,11 @@ Public Class JobTests
     Public Sub ErrorShowsAMessageBoxAndIsLoggedToDebugTxt()
         Directory.CreateDirectory(FolderAllUserSettings)
 
-        ListFile(DevLines.Select(Function(Line) If(Line.Contains("M2"), Row("20", "7", "M2"), Line)).ToArray())
+        Dim Form = ListFile(DevLines.Select(Function(Line) If(Line.Contains("M2"), Row("20", "7", "M2"), Line)).ToArray())
 
         Assert.Equal(1, ClosedBoxes)
+        ' M1 was listed before the read stopped; a partial list must not be offered for deleting.
+        Assert.Empty(Form.lbxMessungen.Items)
         Dim Lines = File.ReadAllLines(Path.Combine(FolderAllUserSettings, "Debug.txt"))
         Assert.StartsWith("/// Debug for ", Lines(0))
         Assert.Contains(New IndexOutOfRangeException().Message, Lines(1))
