@@ -36,7 +36,6 @@ Public Class FrmMeasDelete
     End Sub
 
     Private Sub butMessungenAuflisten_Click(sender As Object, e As EventArgs) Handles butMessungenAuflisten.Click
-        Const WhyAmI As Boolean = True
         Try
             ' Stays disabled unless the list ends up non-empty. After a cancelled dialog the
             ' previous list is kept.
@@ -49,7 +48,7 @@ Public Class FrmMeasDelete
                 Select Case LangExists
                     Case False
                         .Filter = "File name (*.dev)|*.DEV|All files|*.*"
-                    Case WhyAmI
+                    Case True
                         ' This path needs at least five language entries: index 3 labels .dev
                         ' files and index 4 all files.
                         .Filter = LangStrForDelMeas.Item(3) & " (*.dev)|*.DEV|" & LangStrForDelMeas.Item(4) & "|*.*"
@@ -165,7 +164,6 @@ Public Class FrmMeasDelete
     End Function
 
     Private Sub butMessungLoeschen_Click(sender As Object, e As EventArgs) Handles butMessungLoeschen.Click
-        Const WhyAmI As Boolean = True
         Try
             MyMeasurementsForDeleting = New List(Of String)
 
@@ -188,7 +186,7 @@ Public Class FrmMeasDelete
                         Select Case IsNumeric(Split(My3DCSOutputs.Item(NewOutPutLoop), vbTab)(0))
                             Case False
                                 MyNew3DCSOutputs.Add(My3DCSOutputs.Item(NewOutPutLoop))
-                            Case WhyAmI
+                            Case True
                                 Select Case Split(My3DCSOutputs.Item(NewOutPutLoop), vbTab)(0) = 20
                                     Case True
                                         If DeleteMeasurements(Split(My3DCSOutputs.Item(NewOutPutLoop), vbTab)(1)) = False Then
@@ -227,12 +225,11 @@ Public Class FrmMeasDelete
     ''' gains a trailing tab, because Case 1 is tested first.
     ''' </summary>
     Private Function MeasurmentsLineWithCorrectCounter(ByVal CurLine As String) As String
-        Const WhyAmI As Boolean = True
         Dim NewLine As String
 
         Try
             Select Case IsNumeric(Split(CurLine, vbTab)(0))
-                Case WhyAmI
+                Case True
                     Select Case Split(CurLine, vbTab)(0)
                         Case 10, 11, 12, 13, 30
                             Return CurLine
