@@ -124,8 +124,8 @@ Public Class FrmMeasDelete
 
                         If ListOfAllMeasurements = False Then
                             If IsNumeric(AreaTyp) AndAlso AreaTyp = 20 Then
-                                Dim MeasName As String = Split(.Item(.Count - 1).ToString, vbTab)(1) & vbTab & Split(.Item(.Count - 1).ToString, vbTab)(2) &
-                                                         vbTab & Split(.Item(.Count - 1).ToString, vbTab)(3) & vbTab & Split(.Item(.Count - 1).ToString, vbTab)(4)
+                                Dim MeasName As String = Split(.Item(.Count - 1), vbTab)(1) & vbTab & Split(.Item(.Count - 1), vbTab)(2) &
+                                                         vbTab & Split(.Item(.Count - 1), vbTab)(3) & vbTab & Split(.Item(.Count - 1), vbTab)(4)
 
                                 lbxMessungen.Items.Add(MeasName)
                             End If

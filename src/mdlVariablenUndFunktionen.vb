@@ -7,9 +7,9 @@ Module mdlVariablenUndFunktionen
     ''' Per-application folder that holds Debug.txt. It is created at form load, and logging needs
     ''' it to exist.
     ''' </summary>
-    Public FolderAllUserSettings As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments).ToString & "\Northwind\" & "3DCS Konverter\" & My.Application.Info.AssemblyName & "\"
+    Public FolderAllUserSettings As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments) & "\Northwind\3DCS Konverter\" & My.Application.Info.AssemblyName & "\"
     Public LangExists As Boolean
-    Public LanguagePath As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments).ToString & "\Northwind\3DCS Konverter\Language\"
+    Public LanguagePath As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments) & "\Northwind\3DCS Konverter\Language\"
 
     ''' <summary>
     ''' Returns the names, without extension, of top-level files in strSuchOrdner that match the
@@ -50,9 +50,9 @@ Module mdlVariablenUndFunktionen
         Dim info As FileInfo
 
         ' Lines to write
-        datestr = Format(Today, "dd.MM.yyyy").ToString & " " & Format(TimeOfDay, "HH:mm:ss").ToString
+        datestr = Format(Today, "dd.MM.yyyy") & " " & Format(TimeOfDay, "HH:mm:ss")
 
-        stack = ex.StackTrace.ToString
+        stack = ex.StackTrace
 
         Const ShowFilenames As Boolean = True
 
