@@ -18,18 +18,16 @@ Module mdlVariablenUndFunktionen
     ''' </summary>
     Public Function DirDurchsuchen(ByVal strPfad As String, ByVal strKuerzel As String, ByVal strSuchOrdner As String) As List(Of String)
         Dim Auflistung As List(Of String)
-        Dim ListeEinstellungen As String
-        Dim ListeZwischen As String
+        Dim Dateiname As String
         Try
             Auflistung = New List(Of String)
 
             If Directory.Exists(strSuchOrdner) Then
-                For Each ListeOrdnerName As String In My.Computer.FileSystem.GetFiles(strSuchOrdner, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, strKuerzel)
+                For Each Dateipfad As String In My.Computer.FileSystem.GetFiles(strSuchOrdner, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, strKuerzel)
 
-                    ListeEinstellungen = Path.GetFileName(ListeOrdnerName)
-                    If Split(ListeEinstellungen, "^").Length <= 1 And Split(ListeEinstellungen, "~").Length <= 1 Then
-                        ListeZwischen = Path.GetFileNameWithoutExtension(ListeEinstellungen)
-                        Auflistung.Add(ListeZwischen)
+                    Dateiname = Path.GetFileName(Dateipfad)
+                    If Split(Dateiname, "^").Length <= 1 And Split(Dateiname, "~").Length <= 1 Then
+                        Auflistung.Add(Path.GetFileNameWithoutExtension(Dateiname))
                     End If
 
                 Next
