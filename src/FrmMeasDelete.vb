@@ -147,7 +147,7 @@ Public Class FrmMeasDelete
     ''' Returns True when the number in field 1 of a file line equals the first field of a selected
     ''' list item. The comparison is textual, so "5" and "05" differ.
     ''' </summary>
-    Public Function DeleteMeasurements(ByVal Measuremant As String) As Boolean
+    Public Function IsSelectedForDeleting(ByVal Measuremant As String) As Boolean
         Try
             For MyMeasureCount As Integer = 0 To MyMeasurementsForDeleting.Count - 1
 
@@ -189,7 +189,7 @@ Public Class FrmMeasDelete
                             Case True
                                 Select Case Split(My3DCSOutputs.Item(NewOutPutLoop), vbTab)(0) = 20
                                     Case True
-                                        If DeleteMeasurements(Split(My3DCSOutputs.Item(NewOutPutLoop), vbTab)(1)) = False Then
+                                        If IsSelectedForDeleting(Split(My3DCSOutputs.Item(NewOutPutLoop), vbTab)(1)) = False Then
                                             MyNew3DCSOutputs.Add(My3DCSOutputs.Item(NewOutPutLoop))
                                         End If
                                     Case False
